@@ -65,7 +65,7 @@ Public Class Accents
         Me.Width = buttonArray(buttonArray.GetUpperBound(0)).Left + Button1.Width
     End Sub
 
-    Private Sub ComboBox1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ComboBox1.MouseClick
+    Private Sub ComboBox1_MouseClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.MouseClick, ComboBox1.Click
         ' Any click on the combo box ends move mode.
         If MoveMe Then
             MoveMe = Not MoveMe
