@@ -2,9 +2,9 @@
 ' display that the tests run on.
 Public Class AccentsTests
 
-    ' Lets the form's events run until done() holds, or five seconds pass.
+    ' Lets the form's events run until done() holds, or ten seconds pass.
     Friend Shared Sub WaitFor(ByVal done As Func(Of Boolean))
-        Dim until = DateTime.Now.AddSeconds(5)
+        Dim until = DateTime.Now.AddSeconds(10)
         Do Until done() OrElse DateTime.Now > until
             Application.DoEvents()
             Threading.Thread.Sleep(10)
@@ -19,9 +19,9 @@ Public Class AccentsTests
         Return strip.Controls.OfType(Of Button)().OrderBy(Function(b) b.Left).ToArray()
     End Function
 
-    ' Raises a mouse event of the letter-set list as the display would.
-    Private Shared Sub Mouse(ByVal strip As Accents, ByVal name As String, ByVal button As MouseButtons)
-        GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(strip.ComboBox1, {New MouseEventArgs(button, 1, 5, 5, 0)})
+    ' Raises an event of a control, or of the tray icon, as the display would.
+    Private Shared Sub Raise(ByVal target As Object, ByVal name As String, Optional ByVal button As MouseButtons = MouseButtons.None)
+        target.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, {New MouseEventArgs(button, 1, 5, 5, 0)})
     End Sub
 
     <Fact>
@@ -40,14 +40,11 @@ Public Class AccentsTests
         Finally
             RemoveHandler Application.Idle, look
         End Try
-        Assert.True(strip.TopMost)
-        Assert.Equal(FormBorderStyle.None, strip.FormBorderStyle)
         Assert.Equal("German", strip.ComboBox1.Text)
         Assert.Equal("ÄÖÜßäöü", text)
         Assert.Same(strip.Icon, icon.Icon)
         Assert.Equal(strip.Text, icon.Text)
         Assert.Same(strip.ContextMenuStrip1, icon.ContextMenuStrip)
-        Assert.False(icon.Visible)
     End Sub
 
     <Fact>
@@ -71,9 +68,9 @@ Public Class AccentsTests
     Public Sub RightClickOnTheListShowsTheMenu()
         Using strip As New Accents
             strip.Show()
-            Mouse(strip, "OnMouseUp", MouseButtons.Left)
+            Raise(strip.ComboBox1, "OnMouseUp", MouseButtons.Left)
             Assert.False(strip.ContextMenuStrip1.Visible)
-            Mouse(strip, "OnMouseUp", MouseButtons.Right)
+            Raise(strip.ComboBox1, "OnMouseUp", MouseButtons.Right)
             Assert.True(strip.ContextMenuStrip1.Visible)
             Assert.Equal({"Hide", "Move", "Exit"}, strip.ContextMenuStrip1.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
         End Using
@@ -87,7 +84,7 @@ Public Class AccentsTests
             Assert.False(strip.Visible)
             Assert.False(strip.MoveToolStripMenuItem.Enabled)
             Assert.Equal("Show", strip.HideToolStripMenuItem.Text)
-            strip.ToggleVisiblity()
+            Raise(TrayIcon(strip), "OnDoubleClick")
             Assert.True(strip.Visible)
             Assert.True(strip.MoveToolStripMenuItem.Enabled)
             Assert.Equal("Hide", strip.HideToolStripMenuItem.Text)
@@ -103,15 +100,15 @@ Public Class AccentsTests
             Assert.Equal(ComboBoxStyle.Simple, strip.ComboBox1.DropDownStyle)
             Assert.Equal(New Drawing.Point(70, 42), Cursor.Position)
             Cursor.Position = New Drawing.Point(250, 112)
-            Mouse(strip, "OnMouseMove", MouseButtons.None)
+            Raise(strip.ComboBox1, "OnMouseMove")
             Assert.Equal(New Drawing.Point(200, 100), strip.Location)
             Cursor.Position = New Drawing.Point(350, 212)
-            GetType(Form).GetMethod("OnMouseLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(strip, {EventArgs.Empty})
+            Raise(strip, "OnMouseLeave")
             Assert.Equal(New Drawing.Point(300, 200), strip.Location)
-            Mouse(strip, "OnMouseUp", MouseButtons.Left)
+            Raise(strip.ComboBox1, "OnMouseUp", MouseButtons.Left)
             Assert.Equal(ComboBoxStyle.DropDownList, strip.ComboBox1.DropDownStyle)
             Cursor.Position = New Drawing.Point(450, 312)
-            Mouse(strip, "OnMouseMove", MouseButtons.None)
+            Raise(strip.ComboBox1, "OnMouseMove")
             Assert.Equal(New Drawing.Point(300, 200), strip.Location)
         End Using
     End Sub

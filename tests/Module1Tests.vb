@@ -7,16 +7,12 @@ Public Class Module1Tests
 
     <Fact>
     Public Sub ClicksPutLettersIntoTheCaptionedWindowBelowInOrder()
-        Dim typed As New List(Of String)
+        Dim typed As New Concurrent.ConcurrentQueue(Of String)
         Dim start As New ProcessStartInfo("mono", """" & GetType(Target).Assembly.Location & """") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8}
         Using program = Process.Start(start),
               untitled As New Form With {.StartPosition = FormStartPosition.Manual, .Location = New Drawing.Point(0, 300)},
               strip As New Accents
-            AddHandler program.OutputDataReceived, Sub(sender, e)
-                                                       SyncLock typed
-                                                           typed.Add(e.Data)
-                                                       End SyncLock
-                                                   End Sub
+            AddHandler program.OutputDataReceived, Sub(sender, e) typed.Enqueue(e.Data)
             program.BeginOutputReadLine()
             Try
                 AccentsTests.WaitFor(Function() typed.Contains("ready"))
