@@ -52,11 +52,12 @@ Public Class Accents
             End If
             buttonArray(i).Text = lg(i)
         Next
-        ' Extra buttons from a longer set are taken off the form and the array is cut to the
-        ' new set's length.
+        ' Extra buttons from a longer set are taken off the form and disposed, and the array is
+        ' cut to the new set's length.
         If buttonArray.GetUpperBound(0) > lg.Length - 1 Then
             For i = lg.Length To buttonArray.GetUpperBound(0)
                 Me.Controls.Remove(buttonArray(i))
+                buttonArray(i).Dispose()
             Next
             ReDim Preserve buttonArray(lg.Length - 1)
         End If
