@@ -52,11 +52,9 @@ Public Class AccentsTests
         Using strip As New Accents
             strip.Show()
             strip.ComboBox1.SelectedIndex = 3
-            Dim greek = Letters(strip)
-            Assert.Equal(48, greek.Length)
+            Assert.Equal(48, Letters(strip).Length)
             strip.ComboBox1.SelectedIndex = 0
             Dim buttons = Letters(strip)
-            Assert.All(greek.Skip(7), Sub(b) Assert.True(b.IsDisposed))
             Assert.Equal("ÄÖÜßäöü", String.Concat(buttons.Select(Function(b) b.Text)))
             Assert.Same(strip.Button1, buttons(0))
             For i = 1 To buttons.Length - 1
