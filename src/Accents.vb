@@ -2,7 +2,7 @@ Public Class Accents
 
     Private buttonArray() As Button, myIcon As NotifyIcon, MoveMe As Boolean
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Accents_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ReDim buttonArray(0)
         buttonArray(0) = Button1
         ' Setting the index raises SelectedIndexChanged, which builds the letter buttons, so
@@ -111,7 +111,7 @@ Public Class Accents
         DoIt(Me.Handle, sender.Text)
     End Sub
 
-    Private Sub Form1_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+    Private Sub Accents_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         ' The tray icon is not one of the form's controls, so it is hidden here when the form
         ' goes away.
         myIcon.Visible = False
