@@ -134,8 +134,7 @@ Public Class Accents
         ComboBox1.DropDownStyle = ComboBoxStyle.Simple
         buttonArray(0).Focus()
         ComboBox1.Height = Me.Height
-        Dim p As Point = New Point(Me.Left + 50, Me.Top + 12)
-        Cursor.Position = p
+        Cursor.Position = New Point(Me.Left + 50, Me.Top + 12)
     End Sub
 
     Private Sub Accents_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MouseLeave
