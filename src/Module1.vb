@@ -105,15 +105,15 @@ Module Module1
     End Function
 
     Public Function IsStylishWindow(ByVal hwnd As IntPtr) As Boolean
-        Dim [long] As Integer
-        [long] = GetWindowLong(hwnd, GWL_STYLE)
+        Dim style As Integer
+        style = GetWindowLong(hwnd, GWL_STYLE)
         Dim res
-        res = ([long] And WS_POPUP) <> WS_POPUP
+        res = (style And WS_POPUP) <> WS_POPUP
 
-        [long] = GetWindowLong(hwnd, GWL_EXSTYLE)
+        style = GetWindowLong(hwnd, GWL_EXSTYLE)
         Dim top
         ' Topmost windows are skipped so that the target is an ordinary window.
-        top = ([long] And WS_EX_TOPMOST) <> WS_EX_TOPMOST
+        top = (style And WS_EX_TOPMOST) <> WS_EX_TOPMOST
 
         ' Our own window is matched even when it is topmost; only the popup check applies to it.
         If (hwnd = myHandle) Then Return res
