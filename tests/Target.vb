@@ -1,6 +1,6 @@
-' Run as a program, the test assembly is the other program's window that job 3 types into:
-' a captioned window with a text box, which writes "ready" and then each new text of the box
-' to standard output.
+' Run as a program, the test assembly is the other program's window that a letter button
+' types into: a captioned window with a text box, which writes "ready" and then each new text
+' of the box to standard output.
 Module Target
 
     Sub Main()
